@@ -613,7 +613,7 @@ Public Class form1
     End Sub
 
 
-    Private Sub Label14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label14.Click
+    Friend Sub Label14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label14.Click
         Dim i As Integer
         Dim myProcess As Process()
         ' Every kingsrv process is killed, not just the first one.
