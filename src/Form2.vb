@@ -31,7 +31,7 @@ Public Class form2
             If form1.Label13.Enabled = True Then
 
                 form1.NotifyIcon1.Visible = False
-                Windows.Forms.Application.Exit()
+                End
 
             Else
 
@@ -148,7 +148,7 @@ Public Class form2
                 Else
 
                     form1.NotifyIcon1.Visible = False
-                    Windows.Forms.Application.Exit()
+                    End
 
                 End If
 
@@ -157,7 +157,7 @@ Public Class form2
         Else
 
             form1.NotifyIcon1.Visible = False
-            Windows.Forms.Application.Exit()
+            End
 
         End If
 

@@ -73,11 +73,11 @@ Public Class form1
     End Sub
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Single-instance check by process name. A second copy tells the user and asks to exit.
+        ' Single-instance check by process name. A second copy tells the user and ends.
         Dim procList As Process() = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
         If procList.Length > 1 Then
             MessageBox.Show("同一程序已在运行!")
-            Application.Exit()
+            End
         End If
 
         '当前时间显示
