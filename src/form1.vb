@@ -202,10 +202,12 @@ Public Class form1
         End If
 
         '程序打开时到托盘
+        ' Hide is put off until Show, which follows Load, has made the form visible; and the taskbar
+        ' button goes before the minimise, as re-creating a minimised window never ends under Mono.
         If CheckBox2.Checked = True Then
-            Me.WindowState = FormWindowState.Minimized
-            Me.Hide()
             ShowInTaskbar = False
+            Me.WindowState = FormWindowState.Minimized
+            Me.BeginInvoke(New MethodInvoker(AddressOf Hide))
         End If
 
     End Sub
