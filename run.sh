@@ -20,7 +20,9 @@ case "${1:-}" in
     cp -r $tests/. "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/. "$fresh"
     export MONO_REGISTRY_PATH="$fresh/registry" SHUTDOWN_STUB_LOG="$fresh/shutdown.log"
     rc=0
-    xvfb-run -a mono "$fresh/xunit.console.exe" "$fresh/Tests.exe" -noshadow -parallel none | tee "$fresh/summary" || rc=$?
+    # A window manager, as on a desktop: without one, X windows are never minimised.
+    xvfb-run -a sh -c 'openbox & sleep 1; exec mono "$0"/xunit.console.exe "$0"/Tests.exe -noshadow -parallel none "$@"' "$fresh" "${@:2}" |
+      tee "$fresh/summary" || rc=$?
     grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$fresh/summary" |
       awk -F'[:,] *' '{ print $2 - $4 - $6 - $8 " passed, " $4 + $6 " failed" }'
     exit $rc
