@@ -26,6 +26,14 @@ Public MustInherit Class AppTest
     Private ReadOnly watcher As New Timer With {.Interval = 50}
     Private kingsrv As Process
 
+    ''' <summary>
+    ''' Mono sends a disposed form's late window messages on, and meets the exception they raise
+    ''' with Application.Exit, which would end the runner through form1's End: they are only shown.
+    ''' </summary>
+    Shared Sub New()
+        AddHandler Application.ThreadException, Sub(sender, e) Console.WriteLine(e.Exception.Message)
+    End Sub
+
     Protected Sub New()
         File.Delete(ConfigPath)
         File.Delete(LogPath)
