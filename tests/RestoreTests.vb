@@ -4,7 +4,7 @@ Imports kingstart
 Public Class RestoreTests
     Inherits AppTest
 
-    Private ReadOnly overtime As Date = Date.Today.AddHours(Date.Now.Hour).AddMinutes(Date.Now.Minute + 5)
+    Private ReadOnly overtime As Date = Date.Now.AddMinutes(5)
     Private main As form1
     Private prompt As Form3
 
