@@ -17,6 +17,7 @@ export PATH="$PWD/stubs:$PATH" MONO_IOMAP=all
 case "${1:-}" in
   test)
     fresh=$(mktemp -d)
+    trap 'rm -rf "$fresh"' EXIT
     cp -r $tests/. "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/. "$fresh"
     export MONO_REGISTRY_PATH="$fresh/registry" SHUTDOWN_STUB_LOG="$fresh/shutdown.log"
     rc=0

@@ -77,6 +77,7 @@ Public Class form1
         Dim procList As Process() = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
         If procList.Length > 1 Then
             MessageBox.Show("同一程序已在运行!")
+            NotifyIcon1.Visible = False
             End
         End If
 
