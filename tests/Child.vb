@@ -27,9 +27,7 @@ Public Class Child
     Private Sub Run(ByVal scenario As String)
         Dim main As form1 = kingstart.My.MyProject.Forms.form1
         Select Case scenario
-            Case "label" : Click(main.Label15)
-            Case "menu" : main.ToolStripMenuItem3.PerformClick()
-            Case "window" : main.Close()
+            Case "label", "menu", "window" : ExitBy(main, scenario)
             Case "confirm-single", "confirm-interval", "confirm-kingsrv"
                 If scenario = "confirm-single" Then Click(main.RadioButton1)
                 Click(main.Label13)

@@ -36,11 +36,7 @@ Public Class ExitTests
         Dim main As form1 = Start()
         If mode = "single" Then Click(main.RadioButton1)
         Click(main.Label13)
-        Select Case how
-            Case "window" : main.Close()
-            Case "label" : Click(main.Label15)
-            Case "menu" : main.ToolStripMenuItem3.PerformClick()
-        End Select
+        ExitBy(main, how)
         Dim confirmation As form2 = kingstart.My.MyProject.Forms.Form2
         Assert.True(confirmation.Visible)
         Assert.StartsWith(message, confirmation.Label3.Text)

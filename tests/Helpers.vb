@@ -93,6 +93,15 @@ Public MustInherit Class AppTest
         Pump(100)
     End Sub
 
+    ''' <summary>One of the three ways to exit: the 退出 label, the tray menu's 退出, closing the window.</summary>
+    Protected Shared Sub ExitBy(ByVal main As form1, ByVal how As String)
+        Select Case how
+            Case "label" : Click(main.Label15)
+            Case "menu" : main.ToolStripMenuItem3.PerformClick()
+            Case "window" : main.Close()
+        End Select
+    End Sub
+
     Protected Shared Function Setting(ByVal name As String) As String
         Dim doc As New XmlDocument
         doc.Load(ConfigPath)
