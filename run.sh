@@ -9,9 +9,11 @@ cd "$(dirname "$0")"
 dotnet build tests/Tests.vbproj -c Release -nologo -v q
 app=src/bin/Release/net48
 tests=tests/bin/Release/net48
+# Built only when missing or older than the source: a running kingsrv or kingstart whose file is
+# replaced is named "NAME (deleted)" by Mono, and another copy no longer finds it by its name.
 for out in $app $tests; do
-  gcc -shared -fPIC -o $out/libkernel32.so stubs/kernel32.c
-  gcc -o $out/kingsrv stubs/kingsrv.c
+  [ $out/libkernel32.so -nt stubs/kernel32.c ] || gcc -shared -fPIC -o $out/libkernel32.so stubs/kernel32.c
+  [ $out/kingsrv -nt stubs/kingsrv.c ] || gcc -o $out/kingsrv stubs/kingsrv.c
 done
 export PATH="$PWD/stubs:$PATH" MONO_IOMAP=all
 case "${1:-}" in
@@ -30,7 +32,7 @@ case "${1:-}" in
     ;;
   start)
     # Mono's copy under the program's name: another copy of kingstart sees this one by that name.
-    cp -f "$(readlink -f "$(command -v mono)")" $app/kingstart
+    [ -e $app/kingstart ] || cp "$(readlink -f "$(command -v mono)")" $app/kingstart
     cd $app && exec ./kingstart kingstart.exe
     ;;
   *) echo "usage: $0 test|start" >&2; exit 2 ;;
