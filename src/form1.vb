@@ -73,6 +73,11 @@ Public Class form1
     End Sub
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Mono raises Load again whenever the window is re-created, as a change of ShowInTaskbar
+        ' does; Windows raises it once, so only the first one runs.
+        Static loaded As Boolean
+        If loaded Then Exit Sub
+        loaded = True
         ' Single-instance check by process name. A second copy tells the user and ends.
         Dim procList As Process() = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
         If procList.Length > 1 Then
@@ -203,12 +208,15 @@ Public Class form1
         End If
 
         '程序打开时到托盘
-        ' Hide is put off until Show, which follows Load, has made the form visible; and the taskbar
-        ' button goes before the minimise, as re-creating a minimised window never ends under Mono.
+        ' Put off until Show, which follows Load, has made the form visible: under Mono a window
+        ' re-created for ShowInTaskbar during Load leaves the first one shown, and re-creating a
+        ' minimised one never ends, so the taskbar button goes before the minimise.
         If CheckBox2.Checked = True Then
-            ShowInTaskbar = False
-            Me.WindowState = FormWindowState.Minimized
-            Me.BeginInvoke(New MethodInvoker(AddressOf Hide))
+            Me.BeginInvoke(New MethodInvoker(Sub()
+                                                 ShowInTaskbar = False
+                                                 Me.WindowState = FormWindowState.Minimized
+                                                 Me.Hide()
+                                             End Sub))
         End If
 
     End Sub

@@ -102,6 +102,27 @@ Public MustInherit Class AppTest
         End Select
     End Sub
 
+    ''' <summary>
+    ''' What X shows, which Form.Visible does not tell under Mono: whether a window named as the
+    ''' form is mapped and in the Normal state, once the window manager has had a moment.
+    ''' </summary>
+    Protected Shared Function Shown(ByVal form As Form) As Boolean
+        Pump(1000)
+        For Each line As String In X("xwininfo", "-root -tree").Split(ChrW(10))
+            If line.Contains("""" & form.Text & """:") Then
+                Dim window As String = line.Trim().Split(" "c)(0)
+                If X("xwininfo", "-id " & window).Contains("IsViewable") AndAlso X("xprop", "-id " & window & " WM_STATE").Contains("window state: Normal") Then Return True
+            End If
+        Next
+        Return False
+    End Function
+
+    Private Shared Function X(ByVal command As String, ByVal arguments As String) As String
+        Using tool As Process = Process.Start(New ProcessStartInfo(command, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
+            Return tool.StandardOutput.ReadToEnd()
+        End Using
+    End Function
+
     Protected Shared Function Setting(ByVal name As String) As String
         Dim doc As New XmlDocument
         doc.Load(ConfigPath)

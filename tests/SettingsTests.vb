@@ -56,22 +56,28 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub StoredCheckBox2OpensHidden()
+    Public Sub StoredCheckBox2OpensHiddenAndTheTrayShowsIt()
         Click(Start().CheckBox2)
         Dim main As form1 = Start()
-        Assert.False(main.Visible)
+        Assert.False(Shown(main))
+        main.ToolStripMenuItem1.PerformClick()
+        Assert.True(Shown(main))
     End Sub
 
+    ''' <summary>Minimised with 最小化时到托盘, also while 程序打开时到托盘 is checked.</summary>
     <Fact>
-    Public Sub TrayShowsTheWindowAgain()
+    Public Sub TrayShowsTheMinimisedWindowAgain()
         Dim main As form1 = Start()
-        main.Hide()
+        Click(main.CheckBox3)
+        Click(main.CheckBox2)
+        main.WindowState = FormWindowState.Minimized
+        Assert.False(Shown(main))
         GetType(NotifyIcon).GetMethod("OnMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main.NotifyIcon1, {New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)})
-        Assert.True(main.Visible)
-        main.Hide()
+        Assert.True(Shown(main))
+        main.WindowState = FormWindowState.Minimized
+        Assert.False(Shown(main))
         main.ToolStripMenuItem1.PerformClick()
-        Assert.True(main.Visible)
-        Assert.Equal(FormWindowState.Normal, main.WindowState)
+        Assert.True(Shown(main))
     End Sub
 
     <Fact>
