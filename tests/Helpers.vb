@@ -39,7 +39,10 @@ Public MustInherit Class AppTest
         File.Delete(LogPath)
         File.Delete(ShutdownLog)
         Registry.LocalMachine.DeleteSubKeyTree(ServiceKey, False)
-        Registry.LocalMachine.CreateSubKey(RunKey).DeleteValue("kingstart", False)
+        ' Closed at once: Mono writes a key left open about 3 s later, over what a child wrote since.
+        Using run As RegistryKey = Registry.LocalMachine.CreateSubKey(RunKey)
+            run.DeleteValue("kingstart", False)
+        End Using
         AddHandler watcher.Tick, AddressOf CloseDialogs
         watcher.Start()
     End Sub
