@@ -55,18 +55,22 @@ Public Class form2
                         CreateObject("Wscript.Shell").Regread("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\Enum\")
                         CreateObject("Wscript.Shell").Regread("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\Security\")
                         CreateObject("Wscript.Shell").Regread("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\")
-                        CreateObject("Wscript.Shell").Regread("HKLM\SOFTWARE\Microsoft\Windows\CurrentVersion\Run\kingstart")
 
 
-                        ' The registry entries are deleted only when the error number left by the
-                        ' reads differs from this code.
+                        ' The service keys are deleted only when the error number left by their
+                        ' reads differs from this code; the Run value, which background-only does
+                        ' not write, is read and deleted on its own.
                         If Err.Number <> -2147024894 Then
 
                             CreateObject("Wscript.Shell").RegDelete("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\Enum\")
                             CreateObject("Wscript.Shell").RegDelete("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\Security\")
                             CreateObject("Wscript.Shell").RegDelete("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\")
-                            CreateObject("Wscript.Shell").RegDelete("HKLM\SOFTWARE\Microsoft\Windows\CurrentVersion\Run\kingstart")
 
+                        End If
+                        Err.Clear()
+                        CreateObject("Wscript.Shell").Regread("HKLM\SOFTWARE\Microsoft\Windows\CurrentVersion\Run\kingstart")
+                        If Err.Number <> -2147024894 Then
+                            CreateObject("Wscript.Shell").RegDelete("HKLM\SOFTWARE\Microsoft\Windows\CurrentVersion\Run\kingstart")
                         End If
 
                     End If

@@ -416,8 +416,7 @@ Public Class form1
 
     Private Sub Label3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label3.Click
         sfd.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
-        sfd.ShowDialog()
-        If sfd.FileName <> "" Then
+        If sfd.ShowDialog() = DialogResult.OK AndAlso sfd.FileName <> "" Then
             My.Computer.FileSystem.WriteAllText(sfd.FileName, TextBox1.Text, False)
         End If
     End Sub
@@ -533,7 +532,8 @@ Public Class form1
 
                 CreateObject("Wscript.Shell").RegWrite("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\DisplayName", "kingsrv", "REG_SZ")
                 CreateObject("Wscript.Shell").RegWrite("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\Description", "kingstart间隔重启程序的子服务——当需要系统开机（未登陆账号）时启动间隔重启功能，就需要启动此子服务", "REG_SZ")
-                CreateObject("Wscript.Shell").RegWrite("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\ImagePath", Application.StartupPath & "\kingsrv.exe", "REG_EXPAND_SZ")
+                ' Quoted, so that a folder path with spaces names no other program.
+                CreateObject("Wscript.Shell").RegWrite("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\ImagePath", """" & Application.StartupPath & "\kingsrv.exe""", "REG_EXPAND_SZ")
                 CreateObject("Wscript.Shell").RegWrite("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\ObjectName", "LocalSystem", "REG_SZ")
                 ' Type 16 is a service in its own process, Start 2 is automatic start at boot, and
                 ' ErrorControl 1 is normal error handling. Writing under HKLM needs administrator
@@ -547,7 +547,7 @@ Public Class form1
                 ' Unless the user chose background-only, the Run entry opens this form again at
                 ' logon so the countdown is shown.
                 If CheckBox4.Checked = False Then
-                    CreateObject("Wscript.Shell").RegWrite("HKLM\SOFTWARE\Microsoft\Windows\CurrentVersion\Run\kingstart", Application.StartupPath & "\kingstart.exe", "REG_SZ")
+                    CreateObject("Wscript.Shell").RegWrite("HKLM\SOFTWARE\Microsoft\Windows\CurrentVersion\Run\kingstart", """" & Application.StartupPath & "\kingstart.exe""", "REG_SZ")
                 End If
             End If
         End If
@@ -637,19 +637,23 @@ Public Class form1
         myProcess = Nothing
         If TextBox3.Text = "1" Then ' 如果没有前台状态则调用
             ' 0x80070002 is the not-found error that RegRead raises for a missing key, and when it
-            ' is set nothing is deleted. The Enum and Security subkeys are removed before the
-            ' service key because RegDelete cannot remove a key that still has subkeys. On Error
-            ' Resume Next keeps the rest of the stop going if a registry call fails.
+            ' is set the service keys are not deleted. The Run value is read and deleted on its
+            ' own, as background-only writes none. The Enum and Security subkeys are removed
+            ' before the service key because RegDelete cannot remove a key that still has subkeys.
+            ' On Error Resume Next keeps the rest of the stop going if a registry call fails.
             On Error Resume Next
 
             CreateObject("Wscript.Shell").Regread("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\Enum\")
             CreateObject("Wscript.Shell").Regread("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\Security\")
             CreateObject("Wscript.Shell").Regread("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\")
-            CreateObject("Wscript.Shell").Regread("HKLM\SOFTWARE\Microsoft\Windows\CurrentVersion\Run\kingstart")
             If Err.Number <> &H80070002 Then
                 CreateObject("Wscript.Shell").RegDelete("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\Enum\")
                 CreateObject("Wscript.Shell").RegDelete("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\Security\")
                 CreateObject("Wscript.Shell").RegDelete("HKLM\SYSTEM\CurrentControlSet\Services\kingstart\")
+            End If
+            Err.Clear()
+            CreateObject("Wscript.Shell").Regread("HKLM\SOFTWARE\Microsoft\Windows\CurrentVersion\Run\kingstart")
+            If Err.Number <> &H80070002 Then
                 CreateObject("Wscript.Shell").RegDelete("HKLM\SOFTWARE\Microsoft\Windows\CurrentVersion\Run\kingstart")
             End If
         End If
@@ -709,7 +713,7 @@ Public Class form1
         Label17.Text = "倒数时间: " & CStr(tt.Days) & "天" & CStr(tt.Hours) & "小时" & CStr(tt.Minutes) & "分钟" & CStr(tt.Seconds) & "秒"
 
         '时间到时执行关启
-        If CStr(tt.Days) & CStr(tt.Hours) & CStr(tt.Minutes) & CStr(tt.Seconds) = 0 Then
+        If tt.TotalSeconds < 1 Then
             Timer2.Stop()
 
             If RadioButton3.Checked = True Then

@@ -28,8 +28,9 @@ Public Class Child
         Dim main As form1 = kingstart.My.MyProject.Forms.form1
         Select Case scenario
             Case "label", "menu", "window" : ExitBy(main, scenario)
-            Case "confirm-single", "confirm-interval", "confirm-kingsrv"
+            Case "confirm-single", "confirm-interval", "confirm-background", "confirm-kingsrv"
                 If scenario = "confirm-single" Then Click(main.RadioButton1)
+                If scenario = "confirm-background" Then Click(main.CheckBox4)
                 Click(main.Label13)
                 Click(main.Label15)
                 Click(kingstart.My.MyProject.Forms.Form2.Label1)

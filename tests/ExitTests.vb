@@ -20,9 +20,12 @@ Public Class ExitTests
         Assert.Equal(0, RunChild(scenario).ExitCode)
     End Sub
 
-    <Fact>
-    Public Sub ConfirmingTheExitOfAnIntervalRunRemovesIt()
-        Assert.Equal(0, RunChild("confirm-interval").ExitCode)
+    ''' <summary>Background only (CheckBox4) writes no Run value; the service goes all the same.</summary>
+    <Theory>
+    <InlineData("confirm-interval")>
+    <InlineData("confirm-background")>
+    Public Sub ConfirmingTheExitOfAnIntervalRunRemovesIt(ByVal scenario As String)
+        Assert.Equal(0, RunChild(scenario).ExitCode)
         Assert.Null(Registry.LocalMachine.OpenSubKey(ServiceKey))
         Assert.Equal("0", Setting("XunhuangrestText"))
     End Sub

@@ -36,7 +36,7 @@ Public Class RunTests
         Using service As RegistryKey = Registry.LocalMachine.OpenSubKey(ServiceKey)
             Assert.Equal("kingsrv", service.GetValue("DisplayName"))
             Assert.StartsWith("kingstart间隔重启程序的子服务", CStr(service.GetValue("Description")))
-            Assert.Equal(Folder & "\kingsrv.exe", service.GetValue("ImagePath", Nothing, RegistryValueOptions.DoNotExpandEnvironmentNames))
+            Assert.Equal("""" & Folder & "\kingsrv.exe""", service.GetValue("ImagePath", Nothing, RegistryValueOptions.DoNotExpandEnvironmentNames))
             Assert.Equal(RegistryValueKind.ExpandString, service.GetValueKind("ImagePath"))
             Assert.Equal("LocalSystem", service.GetValue("ObjectName"))
             Assert.Equal({16, 2, 1}, {service.GetValue("Type"), service.GetValue("Start"), service.GetValue("ErrorControl")})
@@ -44,7 +44,7 @@ Public Class RunTests
             Assert.NotNull(service.OpenSubKey("Enum"))
             Assert.NotNull(service.OpenSubKey("Security"))
         End Using
-        Assert.Equal(Folder & "\kingstart.exe", Registry.LocalMachine.OpenSubKey(RunKey).GetValue("kingstart"))
+        Assert.Equal("""" & Folder & "\kingstart.exe""", Registry.LocalMachine.OpenSubKey(RunKey).GetValue("kingstart"))
     End Sub
 
     <Fact>
@@ -61,15 +61,15 @@ Public Class RunTests
         Assert.False(main.Timer2.Enabled)
     End Sub
 
-    ''' <summary>Background only (CheckBox4) writes no Run value, and 停止 then finds it missing.</summary>
+    ''' <summary>Background only (CheckBox4) writes no Run value, and 停止 still removes the service.</summary>
     <Fact>
-    Public Sub StopDeletesNothingWhenAnEntryIsMissing()
+    Public Sub StopRemovesTheServiceWhenTheRunValueIsMissing()
         Dim main As form1 = Start()
         Click(main.CheckBox4)
         Click(main.Label13)
         Assert.Null(Registry.LocalMachine.OpenSubKey(RunKey).GetValue("kingstart"))
         Click(main.Label14)
-        Assert.NotNull(Registry.LocalMachine.OpenSubKey(ServiceKey & "\Enum"))
+        Assert.Null(Registry.LocalMachine.OpenSubKey(ServiceKey))
         Assert.Equal("0", Setting("XunhuangrestText"))
     End Sub
 
@@ -103,13 +103,16 @@ Public Class RunTests
         Assert.Equal(File.ReadAllText(LogPath), main.TextBox1.Text)
     End Sub
 
+    ''' <summary>Late: the ticks are held up until the target second has passed.</summary>
     <Theory>
-    <InlineData(False)>
-    <InlineData(True)>
-    Public Sub RestoredCountdownRestartsUnlessKingsrvRuns(ByVal kingsrvRuns As Boolean)
+    <InlineData(False, False)>
+    <InlineData(True, False)>
+    <InlineData(False, True)>
+    Public Sub RestoredCountdownRestartsUnlessKingsrvRuns(ByVal kingsrvRuns As Boolean, ByVal late As Boolean)
         If kingsrvRuns Then StartKingsrv()
         WriteConfig("1", Date.Now.AddSeconds(3))
         Dim main As form1 = Start()
+        If late Then Threading.Thread.Sleep(5000)
         Assert.True(WaitFor(Function() Not main.Timer2.Enabled, 10))
         If kingsrvRuns Then
             Assert.False(File.Exists(ShutdownLog))
