@@ -5,11 +5,11 @@ Imports Microsoft.VisualBasic
 
 Public Class form1
     ''' <summary>
-    ''' tbb is the moment the countdown ends, and taa is the number of seconds until then when it
-    ''' was started.
+    ''' countdownEnd is the moment the countdown ends, and countdownSeconds is the number of seconds
+    ''' until then when it was started.
     ''' </summary>
-    Private tbb As Date
-    Private taa As Integer
+    Private countdownEnd As Date
+    Private countdownSeconds As Integer
 
     ''' <summary>
     ''' Passing -1 for both sizes asks Windows to trim as many pages as possible from this process's
@@ -174,15 +174,15 @@ Public Class form1
             Label16.Text = "关启时间:" & Format(localtime, "yyyy-MM-dd dddd HH:mm:ss").ToString()
             ' A negative difference means the saved time has passed, so the countdown stays off
             ' instead of firing straight away.
-            taa = DateDiff("s", Date.Now, TextBox4.Text)
-            If taa < 0 Then
+            countdownSeconds = DateDiff("s", Date.Now, TextBox4.Text)
+            If countdownSeconds < 0 Then
                 Timer2.Stop()
                 Label16.Enabled = False
                 Label17.Enabled = False
                 Label16.Text = "关启时间:"
                 Label17.Text = "倒数时间:"
             Else
-                tbb = Now.AddSeconds(taa)
+                countdownEnd = Now.AddSeconds(countdownSeconds)
                 Timer2.Start()
             End If
 
@@ -466,13 +466,13 @@ Public Class form1
         ' it.
         If RadioButton1.Checked = True Then
             Label16.Text = "关启时间:" & DateTimePicker1.Value.ToString("yyyy-MM-dd dddd HH:mm:ss")
-            taa = DateDiff("s", Date.Now, DateTimePicker1.Value)
-            If taa < 0 Then
+            countdownSeconds = DateDiff("s", Date.Now, DateTimePicker1.Value)
+            If countdownSeconds < 0 Then
                 Timer2.Stop()
                 Label16.Enabled = False
                 Label17.Enabled = False
             Else
-                tbb = Now.AddSeconds(taa)
+                countdownEnd = Now.AddSeconds(countdownSeconds)
                 Timer2.Start()
             End If
 
@@ -488,13 +488,13 @@ Public Class form1
             hhmm2 = yy & hhmmss
             hhmm3 = hhmm1 & hhmmss
             Label16.Text = "关启时间:" & hhmm2
-            taa = DateDiff("s", Date.Now, hhmm2)
-            If taa < 0 Then
+            countdownSeconds = DateDiff("s", Date.Now, hhmm2)
+            If countdownSeconds < 0 Then
                 Timer2.Stop()
                 Label16.Enabled = False
                 Label17.Enabled = False
             Else
-                tbb = Now.AddSeconds(taa)
+                countdownEnd = Now.AddSeconds(countdownSeconds)
                 Timer2.Start()
             End If
             ' Only when kingsrv is not already running is the state saved and the service written.
@@ -708,12 +708,12 @@ Public Class form1
     End Sub
 
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
-        Dim tt As TimeSpan
-        tt = tbb.Subtract(Now) ' 计算时间差
-        Label17.Text = "倒数时间: " & CStr(tt.Days) & "天" & CStr(tt.Hours) & "小时" & CStr(tt.Minutes) & "分钟" & CStr(tt.Seconds) & "秒"
+        Dim remaining As TimeSpan
+        remaining = countdownEnd.Subtract(Now) ' 计算时间差
+        Label17.Text = "倒数时间: " & CStr(remaining.Days) & "天" & CStr(remaining.Hours) & "小时" & CStr(remaining.Minutes) & "分钟" & CStr(remaining.Seconds) & "秒"
 
         '时间到时执行关启
-        If tt.TotalSeconds < 1 Then
+        If remaining.TotalSeconds < 1 Then
             Timer2.Stop()
 
             If RadioButton3.Checked = True Then
