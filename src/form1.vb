@@ -457,11 +457,11 @@ Public Class form1
         ComboBox1.Enabled = False
         ComboBox2.Enabled = False
         ComboBox3.Enabled = False
-        Dim yy As String
+        Dim shownDate As String
         Dim hhmmss As String
-        Dim hhmm1 As String
-        Dim hhmm2 As String
-        Dim hhmm3 As String
+        Dim savedDate As String
+        Dim shownTime As String
+        Dim savedTime As String
         ' One-time mode saves nothing to config.ks, so a restart of the program does not restore
         ' it.
         If RadioButton1.Checked = True Then
@@ -480,15 +480,15 @@ Public Class form1
         If RadioButton2.Checked = True Then
             ' The target is today's date plus the chosen number of days (01 to 360), at the chosen
             ' hour and minute, with seconds set to 00. For example, days "03", hour "04", minute
-            ' "30" gives the date three days after today at 04:30:00. hhmm2 carries the weekday
-            ' name for display. hhmm3 leaves it out and is the value saved as "overtime".
-            yy = Now.Date.AddDays(ComboBox1.Text).ToString("yyyy-MM-dd dddd")
-            hhmm1 = Now.Date.AddDays(ComboBox1.Text).ToString("yyyy-MM-dd")
+            ' "30" gives the date three days after today at 04:30:00. shownTime carries the weekday
+            ' name for display. savedTime leaves it out and is the value saved as "overtime".
+            shownDate = Now.Date.AddDays(ComboBox1.Text).ToString("yyyy-MM-dd dddd")
+            savedDate = Now.Date.AddDays(ComboBox1.Text).ToString("yyyy-MM-dd")
             hhmmss = " " & ComboBox2.Text & ":" & ComboBox3.Text & ":00"
-            hhmm2 = yy & hhmmss
-            hhmm3 = hhmm1 & hhmmss
-            Label16.Text = "关启时间:" & hhmm2
-            countdownSeconds = DateDiff("s", Date.Now, hhmm2)
+            shownTime = shownDate & hhmmss
+            savedTime = savedDate & hhmmss
+            Label16.Text = "关启时间:" & shownTime
+            countdownSeconds = DateDiff("s", Date.Now, shownTime)
             If countdownSeconds < 0 Then
                 Timer2.Stop()
                 Label16.Enabled = False
@@ -524,7 +524,7 @@ Public Class form1
                         listnode.Attributes("ComboBox2Text").Value = ComboBox2.Text
                         listnode.Attributes("ComboBox3Text").Value = ComboBox3.Text
                         listnode.Attributes("XunhuangrestText").Value = TextBox3.Text
-                        listnode.Attributes("overtime").Value = hhmm3
+                        listnode.Attributes("overtime").Value = savedTime
                         xmlreader.Close()
                         xmldom.Save(strxmlval)
                     End If
