@@ -135,19 +135,19 @@ Public Class form1
             If xmlreader.IsStartElement() Then
                 Dim xmldom As XmlDocument = New XmlDocument
                 xmldom.Load(xmlreader)
-                Dim pasxml As XmlNode
-                pasxml = xmldom.SelectSingleNode("kingstart")("config")
-                Dim listnode As XmlNode
-                listnode = pasxml("setting")
-                CheckBox1.Checked = listnode.Attributes("CheckBox1Ched").Value
-                CheckBox2.Checked = listnode.Attributes("CheckBox2Ched").Value
-                CheckBox3.Checked = listnode.Attributes("CheckBox3Ched").Value
-                CheckBox4.Checked = listnode.Attributes("CheckBox4Ched").Value
-                ComboBox1.Text = listnode.Attributes("ComboBox1Text").Value
-                ComboBox2.Text = listnode.Attributes("ComboBox2Text").Value
-                ComboBox3.Text = listnode.Attributes("ComboBox3Text").Value
-                TextBox3.Text = listnode.Attributes("XunhuangrestText").Value
-                TextBox4.Text = listnode.Attributes("overtime").Value
+                Dim confignode As XmlNode
+                confignode = xmldom.SelectSingleNode("kingstart")("config")
+                Dim settingnode As XmlNode
+                settingnode = confignode("setting")
+                CheckBox1.Checked = settingnode.Attributes("CheckBox1Ched").Value
+                CheckBox2.Checked = settingnode.Attributes("CheckBox2Ched").Value
+                CheckBox3.Checked = settingnode.Attributes("CheckBox3Ched").Value
+                CheckBox4.Checked = settingnode.Attributes("CheckBox4Ched").Value
+                ComboBox1.Text = settingnode.Attributes("ComboBox1Text").Value
+                ComboBox2.Text = settingnode.Attributes("ComboBox2Text").Value
+                ComboBox3.Text = settingnode.Attributes("ComboBox3Text").Value
+                TextBox3.Text = settingnode.Attributes("XunhuangrestText").Value
+                TextBox4.Text = settingnode.Attributes("overtime").Value
                 xmlreader.Close()
             End If
         End While
@@ -287,18 +287,18 @@ Public Class form1
             If xmlreader.IsStartElement() Then
                 Dim xmldom As XmlDocument = New XmlDocument
                 xmldom.Load(xmlreader)
-                Dim pasxml As XmlNode
-                pasxml = xmldom.SelectSingleNode("kingstart")("config")
-                Dim listnode As XmlNode
-                listnode = pasxml("setting")
-                CheckBox1.Checked = listnode.Attributes("CheckBox1Ched").Value
-                CheckBox2.Checked = listnode.Attributes("CheckBox2Ched").Value
-                CheckBox3.Checked = listnode.Attributes("CheckBox3Ched").Value
-                CheckBox4.Checked = listnode.Attributes("CheckBox4Ched").Value
-                ComboBox1.Text = listnode.Attributes("ComboBox1Text").Value
-                ComboBox2.Text = listnode.Attributes("ComboBox2Text").Value
-                ComboBox3.Text = listnode.Attributes("ComboBox3Text").Value
-                TextBox3.Text = listnode.Attributes("XunhuangrestText").Value
+                Dim confignode As XmlNode
+                confignode = xmldom.SelectSingleNode("kingstart")("config")
+                Dim settingnode As XmlNode
+                settingnode = confignode("setting")
+                CheckBox1.Checked = settingnode.Attributes("CheckBox1Ched").Value
+                CheckBox2.Checked = settingnode.Attributes("CheckBox2Ched").Value
+                CheckBox3.Checked = settingnode.Attributes("CheckBox3Ched").Value
+                CheckBox4.Checked = settingnode.Attributes("CheckBox4Ched").Value
+                ComboBox1.Text = settingnode.Attributes("ComboBox1Text").Value
+                ComboBox2.Text = settingnode.Attributes("ComboBox2Text").Value
+                ComboBox3.Text = settingnode.Attributes("ComboBox3Text").Value
+                TextBox3.Text = settingnode.Attributes("XunhuangrestText").Value
 
             End If
         End While
@@ -513,18 +513,18 @@ Public Class form1
                     If xmlreader.IsStartElement() Then
                         Dim xmldom As XmlDocument = New XmlDocument
                         xmldom.Load(xmlreader)
-                        Dim pasxml As XmlNode
-                        pasxml = xmldom.SelectSingleNode("kingstart")("config")
-                        Dim listnode As XmlNode
-                        listnode = pasxml("setting")
+                        Dim confignode As XmlNode
+                        confignode = xmldom.SelectSingleNode("kingstart")("config")
+                        Dim settingnode As XmlNode
+                        settingnode = confignode("setting")
                         ' Saved as "1" together with the target time so that Form1_Load can resume
                         ' after an unplanned exit.
                         TextBox3.Text = 1
-                        listnode.Attributes("ComboBox1Text").Value = ComboBox1.Text
-                        listnode.Attributes("ComboBox2Text").Value = ComboBox2.Text
-                        listnode.Attributes("ComboBox3Text").Value = ComboBox3.Text
-                        listnode.Attributes("XunhuangrestText").Value = TextBox3.Text
-                        listnode.Attributes("overtime").Value = savedTime
+                        settingnode.Attributes("ComboBox1Text").Value = ComboBox1.Text
+                        settingnode.Attributes("ComboBox2Text").Value = ComboBox2.Text
+                        settingnode.Attributes("ComboBox3Text").Value = ComboBox3.Text
+                        settingnode.Attributes("XunhuangrestText").Value = TextBox3.Text
+                        settingnode.Attributes("overtime").Value = savedTime
                         xmlreader.Close()
                         xmldom.Save(strxmlval)
                     End If
@@ -675,12 +675,12 @@ Public Class form1
             If xmlreaderr.IsStartElement() Then
                 Dim xmldomm As XmlDocument = New XmlDocument
                 xmldomm.Load(xmlreaderr)
-                Dim pasxmll As XmlNode
+                Dim confignode As XmlNode
 
-                pasxmll = xmldomm.SelectSingleNode("kingstart")("config")
-                Dim listnodm As XmlNode
-                listnodm = pasxmll("setting")
-                listnodm.Attributes("XunhuangrestText").Value = TextBox3.Text
+                confignode = xmldomm.SelectSingleNode("kingstart")("config")
+                Dim settingnode As XmlNode
+                settingnode = confignode("setting")
+                settingnode.Attributes("XunhuangrestText").Value = TextBox3.Text
                 xmlreaderr.Close()
                 xmldomm.Save(strxmlvall)
             End If
@@ -765,12 +765,12 @@ Public Class form1
             If xmlreaderr.IsStartElement() Then
                 Dim xmldomm As XmlDocument = New XmlDocument
                 xmldomm.Load(xmlreaderr)
-                Dim pasxmll As XmlNode
+                Dim confignode As XmlNode
 
-                pasxmll = xmldomm.SelectSingleNode("kingstart")("config")
-                Dim listnodm As XmlNode
-                listnodm = pasxmll("setting")
-                listnodm.Attributes("CheckBox1Ched").Value = CheckBox1.Checked
+                confignode = xmldomm.SelectSingleNode("kingstart")("config")
+                Dim settingnode As XmlNode
+                settingnode = confignode("setting")
+                settingnode.Attributes("CheckBox1Ched").Value = CheckBox1.Checked
                 xmlreaderr.Close()
                 xmldomm.Save(strxmlvall)
             End If
@@ -787,12 +787,12 @@ Public Class form1
             If xmlreaderr.IsStartElement() Then
                 Dim xmldomm As XmlDocument = New XmlDocument
                 xmldomm.Load(xmlreaderr)
-                Dim pasxmll As XmlNode
+                Dim confignode As XmlNode
 
-                pasxmll = xmldomm.SelectSingleNode("kingstart")("config")
-                Dim listnodm As XmlNode
-                listnodm = pasxmll("setting")
-                listnodm.Attributes("CheckBox2Ched").Value = CheckBox2.Checked
+                confignode = xmldomm.SelectSingleNode("kingstart")("config")
+                Dim settingnode As XmlNode
+                settingnode = confignode("setting")
+                settingnode.Attributes("CheckBox2Ched").Value = CheckBox2.Checked
                 xmlreaderr.Close()
                 xmldomm.Save(strxmlvall)
             End If
@@ -812,12 +812,12 @@ Public Class form1
             If xmlreaderr.IsStartElement() Then
                 Dim xmldomm As XmlDocument = New XmlDocument
                 xmldomm.Load(xmlreaderr)
-                Dim pasxmll As XmlNode
+                Dim confignode As XmlNode
 
-                pasxmll = xmldomm.SelectSingleNode("kingstart")("config")
-                Dim listnodm As XmlNode
-                listnodm = pasxmll("setting")
-                listnodm.Attributes("CheckBox3Ched").Value = CheckBox3.Checked
+                confignode = xmldomm.SelectSingleNode("kingstart")("config")
+                Dim settingnode As XmlNode
+                settingnode = confignode("setting")
+                settingnode.Attributes("CheckBox3Ched").Value = CheckBox3.Checked
                 xmlreaderr.Close()
                 xmldomm.Save(strxmlvall)
             End If
@@ -876,12 +876,12 @@ Public Class form1
             If xmlreaderr.IsStartElement() Then
                 Dim xmldomm As XmlDocument = New XmlDocument
                 xmldomm.Load(xmlreaderr)
-                Dim pasxmll As XmlNode
+                Dim confignode As XmlNode
 
-                pasxmll = xmldomm.SelectSingleNode("kingstart")("config")
-                Dim listnodm As XmlNode
-                listnodm = pasxmll("setting")
-                listnodm.Attributes("CheckBox4Ched").Value = CheckBox4.Checked
+                confignode = xmldomm.SelectSingleNode("kingstart")("config")
+                Dim settingnode As XmlNode
+                settingnode = confignode("setting")
+                settingnode.Attributes("CheckBox4Ched").Value = CheckBox4.Checked
                 xmlreaderr.Close()
                 xmldomm.Save(strxmlvall)
             End If
