@@ -87,7 +87,7 @@ Public Class form1
         End If
 
         '当前时间显示
-        Label1.Text = "现在时间:" & Format(Date.Now, "yyyy-MM-dd dddd HH:mm:ss").ToString()
+        Label1.Text = "现在时间:" & Format(Date.Now, "yyyy-MM-dd dddd HH:mm:ss")
 
         '检测文件
         'log.ks
@@ -171,7 +171,7 @@ Public Class form1
             ' "overtime" is parsed with the current culture, so it must stay in the "yyyy-MM-dd
             ' HH:mm:ss" form written by Label13_Click.
             Dim localtime As Date = TextBox4.Text
-            Label16.Text = "关启时间:" & Format(localtime, "yyyy-MM-dd dddd HH:mm:ss").ToString()
+            Label16.Text = "关启时间:" & Format(localtime, "yyyy-MM-dd dddd HH:mm:ss")
             ' A negative difference means the saved time has passed, so the countdown stays off
             ' instead of firing straight away.
             countdownSeconds = DateDiff("s", Date.Now, TextBox4.Text)
@@ -227,7 +227,7 @@ Public Class form1
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         '当前时间显示
-        Label1.Text = "现在时间:" & Format(Date.Now, "yyyy-MM-dd dddd HH:mm:ss").ToString()
+        Label1.Text = "现在时间:" & Format(Date.Now, "yyyy-MM-dd dddd HH:mm:ss")
         SetProcessWorkingSetSize()
         If Process.GetProcessesByName("kingsrv").Length = 0 Then
             If Label13.Enabled = False Then
@@ -258,7 +258,7 @@ Public Class form1
 
 
     Private Sub Label2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label2.Click
-        TextBox1.Text = Format(Date.Now, "记录功能已启用" & vbCrLf & "yyyy-MM-dd dddd HH:mm:ss").ToString() & " " & "记录清空"
+        TextBox1.Text = Format(Date.Now, "记录功能已启用" & vbCrLf & "yyyy-MM-dd dddd HH:mm:ss") & " " & "记录清空"
         Dim writer As StreamWriter
         ' False overwrites the log, so only the header and the clearing entry remain.
         writer = New StreamWriter(Application.StartupPath & "\log.ks", False, Encoding.Default)
@@ -380,7 +380,7 @@ Public Class form1
         ' them by time. Because of minute precision, a time inside the current minute also counts
         ' as past. For example, "…1159" <= "…1200" is True, and so is "…1200" <= "…1200".
         Dim timingtime1 As String = Format(Now, "yyyyMMddHHmm")
-        Dim timingtime2 As String = Format(DateTimePicker1.Value, "yyyyMMddHHmm").ToString()
+        Dim timingtime2 As String = Format(DateTimePicker1.Value, "yyyyMMddHHmm")
 
         If timingtime2 <= timingtime1 Then
             ' Setting Value raises ValueChanged again, but the new value is a minute later, so the
@@ -398,7 +398,7 @@ Public Class form1
         ComboBox3.Enabled = False
         CheckBox4.Enabled = False
         Dim timingtime1 As String = Format(Now, "yyyyMMddHHmm")
-        Dim timingtime2 As String = Format(DateTimePicker1.Value, "yyyyMMddHHmm").ToString()
+        Dim timingtime2 As String = Format(DateTimePicker1.Value, "yyyyMMddHHmm")
 
         If timingtime2 <= timingtime1 Then
             DateTimePicker1.Value = Now.AddMinutes(1).ToString() '如果定期时间不晚于当前时间则设为当前时间+1分钟
@@ -710,7 +710,7 @@ Public Class form1
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
         Dim remaining As TimeSpan
         remaining = countdownEnd.Subtract(Now) ' 计算时间差
-        Label17.Text = "倒数时间: " & CStr(remaining.Days) & "天" & CStr(remaining.Hours) & "小时" & CStr(remaining.Minutes) & "分钟" & CStr(remaining.Seconds) & "秒"
+        Label17.Text = "倒数时间: " & remaining.Days & "天" & remaining.Hours & "小时" & remaining.Minutes & "分钟" & remaining.Seconds & "秒"
 
         '时间到时执行关启
         If remaining.TotalSeconds < 1 Then
@@ -720,7 +720,7 @@ Public Class form1
                 ' Characters in the format string that are not date specifiers pass through
                 ' unchanged, so the leading line break puts each entry on its own line. The entry
                 ' is appended whether or not logging is enabled.
-                TextBox1.Text = Format(Date.Now, vbCrLf & "yyyy-MM-dd dddd HH:mm:ss").ToString() & " " & "前台关机"
+                TextBox1.Text = Format(Date.Now, vbCrLf & "yyyy-MM-dd dddd HH:mm:ss") & " " & "前台关机"
                 Dim writer As StreamWriter
                 writer = New StreamWriter(Application.StartupPath & "\log.ks", True, Encoding.Default)
                 writer.Write(TextBox1.Text)
@@ -735,7 +735,7 @@ Public Class form1
                 ' must be written before this call.
                 Process.Start("shutdown", "-s -f -t 0 ")
             ElseIf RadioButton4.Checked = True AndAlso Process.GetProcessesByName("kingsrv").Length = 0 Then
-                TextBox1.Text = Format(Date.Now, vbCrLf & "yyyy-MM-dd dddd HH:mm:ss").ToString() & " " & "前台重启"
+                TextBox1.Text = Format(Date.Now, vbCrLf & "yyyy-MM-dd dddd HH:mm:ss") & " " & "前台重启"
                 Dim writer As StreamWriter
                 writer = New StreamWriter(Application.StartupPath & "\log.ks", True, Encoding.Default)
                 writer.Write(TextBox1.Text)
@@ -841,7 +841,7 @@ Public Class form1
 
     Private Sub DateTimePicker1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
         Dim timingtime1 As String = Format(Now, "yyyyMMddHHmm")
-        Dim timingtime2 As String = Format(DateTimePicker1.Value, "yyyyMMddHHmm").ToString()
+        Dim timingtime2 As String = Format(DateTimePicker1.Value, "yyyyMMddHHmm")
 
         If timingtime2 <= timingtime1 Then
             DateTimePicker1.Value = Now.AddMinutes(1).ToString() '如果定期时间不晚于当前时间则设为当前时间+1分钟
