@@ -583,9 +583,9 @@ Public Class form1
     End Sub
 
     Private Sub NotifyIcon1_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseDoubleClick
-        Me.Show()
         Me.WindowState = FormWindowState.Normal
         Me.ShowInTaskbar = True
+        Me.Show()
     End Sub
 
     ''' <summary>
@@ -618,9 +618,9 @@ Public Class form1
     End Sub
 
     Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
-        Me.Show()
         Me.WindowState = FormWindowState.Normal
         Me.ShowInTaskbar = True
+        Me.Show()
     End Sub
 
 
@@ -851,13 +851,16 @@ Public Class form1
 
     ''' <summary>
     ''' Minimising hides the form to the tray only when CheckBox3 is checked, and the tray icon or
-    ''' its menu brings it back.
+    ''' its menu brings it back. Mono re-creates the window for a ShowInTaskbar change, in the form's
+    ''' state at that moment, so the form is hidden before the change here, and made Normal before it
+    ''' in the tray's handlers. Else X can take the new window as minimised and go on reporting it so
+    ''' once it is shown again, and this handler hides it again.
     ''' </summary>
     Private Sub form1_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
         If WindowState = FormWindowState.Minimized Then
             If CheckBox3.Checked = True Then
-                ShowInTaskbar = False
                 Me.Hide()
+                ShowInTaskbar = False
 
             End If
         End If
