@@ -582,7 +582,7 @@ Public Class form1
         End If
     End Sub
 
-    Private Sub NotifyIcon1_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseDoubleClick
+    Private Sub NotifyIcon1_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NotifyIcon1.MouseDoubleClick, ToolStripMenuItem1.Click
         Me.WindowState = FormWindowState.Normal
         Me.ShowInTaskbar = True
         Me.Show()
@@ -615,12 +615,6 @@ Public Class form1
             Form2.Show()
             Form2.Label3.Text = "    kingsrv后台服务正在运行.如果" & vbCrLf & "退出,程序将停止监控(如需再次监控," & vbCrLf & "可重新打开前台),但不影响后台操作," & vbCrLf & "你确定要退出监控吗?"
         End If
-    End Sub
-
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
-        Me.WindowState = FormWindowState.Normal
-        Me.ShowInTaskbar = True
-        Me.Show()
     End Sub
 
 
@@ -853,7 +847,7 @@ Public Class form1
     ''' Minimising hides the form to the tray only when CheckBox3 is checked, and the tray icon or
     ''' its menu brings it back. Mono re-creates the window for a ShowInTaskbar change, in the form's
     ''' state at that moment, so the form is hidden before the change here, and made Normal before it
-    ''' in the tray's handlers. Else X can take the new window as minimised and go on reporting it so
+    ''' in the tray's handler. Else X can take the new window as minimised and go on reporting it so
     ''' once it is shown again, and this handler hides it again.
     ''' </summary>
     Private Sub form1_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
